@@ -1,0 +1,46 @@
+Imports System.Drawing.Drawing2D
+Imports System.Drawing
+
+''' <summary>
+''' Draws the fixed 200 by 43 left menu header.
+''' </summary>
+Public Class LeftMenuHeaderImageCommand : Inherits NewImageCommand
+
+    Private _color As Color
+    Private _titlecolor As Color
+    Private _gradientcolor As Color
+    Private _bordercolor As Color
+
+    Public Sub New(ByVal Color As Color, ByVal TitleColor As Color, ByVal GradientColor As Color, ByVal BorderColor As Color)
+        MyBase.New("left_menu_header.gif", 200, 43)
+        _color = Color
+        _titlecolor = TitleColor
+        _gradientcolor = GradientColor
+        _bordercolor = BorderColor
+    End Sub
+
+    Public Overrides Sub ManipulateBitmap()
+        Dim r As New Rectangle(0, 0, 200, 43)
+        ' The whole background fades from the title colour at the top to the base colour at the
+        ' bottom.
+        Dim lgbb2 As New LinearGradientBrush(r, _titlecolor, _color, LinearGradientMode.Vertical)
+        g.FillRectangle(lgbb2, 0, 0, 200, 43)
+
+        ' Left line
+        g.FillRectangle(New SolidBrush(_bordercolor), 0, 0, 1, 43)
+        ' Top line
+        g.FillRectangle(New SolidBrush(_bordercolor), 0, 0, 200, 1)
+        ' Right line
+        g.FillRectangle(New SolidBrush(_bordercolor), 199, 0, 1, 43)
+
+        ' Separator at row 24, inset 4 pixels on each side: 4 + 192 + 4 = 200.
+        g.FillRectangle(New SolidBrush(_bordercolor), 4, 24, 192, 1)
+
+        ' The lower band covers rows 26 to 42 (17 rows).
+        r = New Rectangle(4, 26, 192, 17)
+        lgbb2 = New LinearGradientBrush(r, _gradientcolor, _color, LinearGradientMode.Vertical)
+        g.FillRectangle(lgbb2, 4, 26, 192, 17)
+
+    End Sub
+
+End Class
