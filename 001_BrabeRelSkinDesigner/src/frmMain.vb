@@ -232,7 +232,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub InitComboBox(ByVal Combobox As RibbonComboBox, ByVal Name As String, ByVal Values As List(Of String))
         Combobox.Categories.Add(New GalleryItemPropertySet With {.Label = Name, .CategoryID = 1})
-        For Each val In Values
+        For Each val As String In Values
             Combobox.ItemsSource.Add(New GalleryItemPropertySet With {.Label = val, .CategoryID = 1})
         Next
     End Sub
@@ -358,13 +358,13 @@ Public Class frmMain
         ' Both checkboxes share this handler; their two states are folded into one value, so the
         ' designer always gets the combined result, whichever box was clicked.
         If chkHorizontalRepeat.BooleanValue AndAlso chkVerticalRepeat.BooleanValue Then
-            val = BackgroundRepeat.Both
+            val = BackgroundRepeat.Repeat
         ElseIf chkHorizontalRepeat.BooleanValue And Not chkVerticalRepeat.BooleanValue Then
-            val = BackgroundRepeat.X
+            val = BackgroundRepeat.RepeatX
         ElseIf Not chkHorizontalRepeat.BooleanValue And chkVerticalRepeat.BooleanValue Then
-            val = BackgroundRepeat.Y
+            val = BackgroundRepeat.RepeatY
         Else
-            val = BackgroundRepeat.None
+            val = BackgroundRepeat.NoRepeat
         End If
         _designer.DocumentBackgroundRepeat = val
     End Sub
@@ -671,6 +671,79 @@ Public Class frmMain
         End If
     End Sub
 
+    ''' <summary>
+    ''' Sets every ribbon control from the designer's current values, with the index mappings the
+    ''' handlers state. Values set from code raise no OnExecute.
+    ''' </summary>
+    Private Sub LoadAllValues()
+        SetColorPicker(cpDocumentBackgroundColor, _designer.DocumentBackgroundColor)
+        ApplyBackgroundRepeat(chkHorizontalRepeat, chkVerticalRepeat, _designer.DocumentBackgroundRepeat)
+        Dim gradient As GradientDefinition = _designer.DocumentBackgroundGradient
+        SetColorPicker(cpDocumentBackgroundGradientColor1, gradient.Color1)
+        SetColorPicker(cpDocumentBackgroundGradientColor2, gradient.Color2)
+        cbDocumentBackgroundGradientColor.SelectedItem = gradient.Height \ 10
+        cbDocumentBackgroundGradientColor1Transparent.SelectedItem = PercentFromValue(gradient.Color1.A)
+        cbDocumentBackgroundGradientColor2Transparent.SelectedItem = PercentFromValue(gradient.Color2.A)
+
+        ApplyFont(fcFooter, _designer.FooterFont)
+        SetColorPicker(cpFooterLink, _designer.FooterLinkColor)
+
+        SetColorPicker(cpPageBackgroundColor, _designer.PageBackgroundColor)
+        cbPadding.SelectedItem = _designer.Padding
+        cbOffset.SelectedItem = _designer.Offset \ 5
+        SetColorPicker(cpPageBorderColor, _designer.PageBorderColor)
+        cbPageBorderWidth.SelectedItem = _designer.PageBorderWidth
+        ddgPageBorderStyle.SelectedItem = GetBorderID(_designer.PageBorderStyle)
+        ddgPageBorderStyle.SmallImage = _ribbon.ConvertToUIImage(ilBorders.Images(ddgPageBorderStyle.SelectedItem))
+        SetColorPicker(cpHeaderColor, _designer.HeaderColor)
+        ApplyFont(fcHeader, _designer.HeaderFont)
+        SetColorPicker(cpPageLinkColor, _designer.PageLinkColor)
+
+        SetColorPicker(cpTopMenuColor, _designer.TopMenuBackgroundColor)
+        SetColorPicker(cpTopMenuRollOverColor, _designer.TopMenuHoverColor)
+        cbTopMenuHeight.SelectedItem = (_designer.TopMenuHeight - 30) \ 2
+        cbTopMenuSplitterWidth.SelectedItem = _designer.TopMenuSplitterWidth
+        SetColorPicker(cpTopMenuSplitterColor, _designer.TopMenuSplitterColor)
+        cbTopMenuTopBorderWidth.SelectedItem = _designer.TopMenuTopBorderWidth
+        SetColorPicker(cpTopMenuTopBorderColor, _designer.TopMenuTopBorderColor)
+        cbTopMenuBottomBorderWidth.SelectedItem = _designer.TopMenuBottomBorderWidth
+        SetColorPicker(cpTopMenuBottomBorderColor, _designer.TopMenuBottomBorderColor)
+        cbTopMenuGlowMode.SelectedItem = _designer.TopMenuGlowMode
+        SetColorPicker(cpTopMenuFontColor, _designer.TopMenuFontColor)
+        SetColorPicker(cpTopMenuFontHoverColor, _designer.TopMenuFontHoverColor)
+
+        SetColorPicker(cpSecondaryMenuBackgroundColor, _designer.SecondaryMenuBackgroundColor)
+        SetColorPicker(cpSecondaryMenuTitleBackgroundColor, _designer.SecondaryMenuTitleBackGroundColor)
+        SetColorPicker(cpSecondaryMenuBorderColor, _designer.SecondaryMenuBorderColor)
+        SetColorPicker(cpSecondaryMenuGradientColor, _designer.SecondaryMenuGradientColor)
+        cbSecondaryMenuPosition.SelectedItem = If(_designer.SecondaryMenuPosition = Position.Left, 0, 1)
+        cbSecondaryMenuLeftPadding.SelectedItem = _designer.SecondaryMenuLeftPadding
+        cbSecondaryMenuRightPadding.SelectedItem = _designer.SecondaryMenuRightPadding
+        cbSecondaryMenuTopPadding.SelectedItem = _designer.SecondaryMenuTopPadding
+        SetColorPicker(cpSecondaryMenuHoverColor, _designer.SecondaryMenuHoverColor)
+        SetColorPicker(cpSecondaryMenuHoverBorderColor, _designer.SecondaryMenuBorderHoverColor)
+        chkSecondaryMenuRoundedCorners.BooleanValue = _designer.SecondaryMenuRoundedCorners
+        cbSecondaryMenuGlowMode.SelectedItem = _designer.SecondaryMenuGlowMode
+        ApplyFont(fcSecondaryMenuTitle, _designer.SecondaryMenuTitleFont)
+        ApplyFont(fcSecondaryMenuLinks, _designer.SecondaryMenuLinksFont)
+
+        SetColorPicker(cpContainerTopColor, _designer.ContainerColor)
+        SetColorPicker(cpContainerBorderColor, _designer.ContainerBorderColor)
+        chkContainerRoundedCorners.BooleanValue = _designer.ContainerRoundedCorners
+        cbContainerGlowMode.SelectedItem = _designer.ContainerGlowMode
+
+        SetColorPicker(cpBreadCrumbBackgroundColor, _designer.BreadCrumbBackgroundColor)
+        ApplyFont(fcBreadCrumb, _designer.BreadCrumbFont)
+        ApplyFont(fcBreadCrumbLink, _designer.BreadCrumbLinkFont)
+        ddgBreadCrumbBorderStyle.SelectedItem = GetBorderID(_designer.BreadCrumbBorderStyle)
+        ddgBreadCrumbBorderStyle.SmallImage = _ribbon.ConvertToUIImage(ilBorders.Images(ddgBreadCrumbBorderStyle.SelectedItem))
+        cbBreadCrumbBorderWidth.SelectedItem = _designer.BreadCrumbBorderWidth
+        SetColorPicker(cpBreadCrumbBorderColor, _designer.BreadCrumbBorderColor)
+
+        ApplyFont(fcRightPanelTitle, _designer.RightPanelTitleFont)
+        cbRightPanelPosition.SelectedItem = _designer.RightPanelPosition
+    End Sub
+
     REM Functions for helping the data load
     Private Sub SetColorIcons(ByVal ColorPicker As RibbonDropDownColorPicker)
         ' Both icon sizes are rebuilt from the picker's current colour, so call this after
@@ -772,11 +845,11 @@ Public Class frmMain
         RepeatX.BooleanValue = False
         RepeatY.BooleanValue = False
         Select Case BackgroundRepeat
-            Case Business.BackgroundRepeat.X
+            Case Business.BackgroundRepeat.RepeatX
                 RepeatX.BooleanValue = True
-            Case Business.BackgroundRepeat.Y
+            Case Business.BackgroundRepeat.RepeatY
                 RepeatY.BooleanValue = True
-            Case Business.BackgroundRepeat.Both
+            Case Business.BackgroundRepeat.Repeat
                 RepeatX.BooleanValue = True
                 RepeatY.BooleanValue = True
         End Select

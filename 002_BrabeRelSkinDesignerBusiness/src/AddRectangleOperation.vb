@@ -1,5 +1,6 @@
 Imports System.Drawing
 
+Namespace ImageOperations
 Public Class AddRectangleOperation : Inherits ImageOperationBase
 
     Private _color As Color
@@ -25,3 +26,4 @@ Public Class AddRectangleOperation : Inherits ImageOperationBase
     End Sub
 
 End Class
+End Namespace

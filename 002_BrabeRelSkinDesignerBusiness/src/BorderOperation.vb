@@ -1,5 +1,6 @@
 Imports System.Drawing
 
+Namespace ImageOperations
 Public Class BorderOperation : Inherits ImageOperationBase
 
     Private _size As Integer
@@ -40,3 +41,4 @@ Public Class BorderOperation : Inherits ImageOperationBase
     End Sub
 
 End Class
+End Namespace

@@ -2,6 +2,7 @@ Imports System.Drawing
 Imports System.Drawing.Drawing2D
 Imports System.Windows.Forms
 
+Namespace ImageOperations
 Public Class ContrastGlowOperation : Inherits ImageOperationBase
 
     Private _color As Color
@@ -28,3 +29,4 @@ Public Class ContrastGlowOperation : Inherits ImageOperationBase
     End Sub
 
 End Class
+End Namespace

@@ -480,10 +480,10 @@ Public Class Designer
     End Property
     Public Property SecondaryMenuBorderHoverColor() As System.Drawing.Color
         Get
-            Return ThemeManager.GetSettingsColor("secondarymenubordercolor", "#a3d3ff")
+            Return ThemeManager.GetSettingsColor("secondarymenuborderhovercolor", "#a3d3ff")
         End Get
         Set(ByVal Value As System.Drawing.Color)
-            ThemeManager.SaveSettingsColor("secondarymenubordercolor", Value, False)
+            ThemeManager.SaveSettingsColor("secondarymenuborderhovercolor", Value, False)
             _commgr.ExecuteCommand(_comfactory.GetSecondaryMenuHoverCommand(Me.SecondaryMenuHoverColor, Me.SecondaryMenuBackgroundColor, Value, Me.SecondaryMenuRoundedCorners, Me.SecondaryMenuGlowMode))
         End Set
     End Property

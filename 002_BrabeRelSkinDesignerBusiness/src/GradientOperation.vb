@@ -1,6 +1,7 @@
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
 
+Namespace ImageOperations
 ''' <summary>
 ''' Vertical gradient over the whole bitmap, from Color at the top to Color2 at the bottom.
 ''' </summary>
@@ -47,3 +48,4 @@ Public Class VeryLightGradientOperation : Inherits GradientOperation
         MyBase.New(Color, RGBHSL.ModifyBrightness(Color, 1.5))
     End Sub
 End Class
+End Namespace

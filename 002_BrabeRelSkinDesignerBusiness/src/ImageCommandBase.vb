@@ -99,7 +99,7 @@ Public Class DefaultIconCommand
         previousfile = File.ReadAllBytes(_iconpath)
         ' The source is derived from the icon path: the temp root is stripped and the folder names
         ' are swapped for the template's default folder.
-        IO.File.Copy(_iconpath.Replace(Toolbox.TempPath, "").Replace("TemporaryFiles\", "ThemeTemplates\1.0.2\").Replace("\Theme\", "\Default\"), _iconpath, True)
+        IO.File.Copy(Replace(_iconpath.Replace(Toolbox.TempPath, "").Replace("\", "/").Replace("TemporaryFiles/", "ThemeTemplates/1.0.2/"), "/Theme/", "/Default/", Compare:=CompareMethod.Text), _iconpath, True)
         onImagingChanged(Me, New ImagingChangedEventArgs(""))
     End Sub
     Friend Overrides Sub Undo()

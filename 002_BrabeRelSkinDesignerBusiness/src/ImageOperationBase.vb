@@ -1,5 +1,6 @@
 Imports System.Drawing
 
+Namespace ImageOperations
 Public MustInherit Class ImageOperationBase
 
     ''' <summary>
@@ -9,3 +10,4 @@ Public MustInherit Class ImageOperationBase
     Public MustOverride Sub ExecuteExtension(ByRef g As Graphics, ByRef b As Bitmap)
 
 End Class
+End Namespace

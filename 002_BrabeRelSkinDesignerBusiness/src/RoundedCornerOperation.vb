@@ -1,6 +1,7 @@
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
 
+Namespace ImageOperations
 Public Class RoundedCornerOperation : Inherits ImageOperationBase
 
     Private _radius As Integer
@@ -95,3 +96,4 @@ Public Class RoundedCornerOperation : Inherits ImageOperationBase
     End Sub
 
 End Class
+End Namespace

@@ -81,6 +81,19 @@ Public Class Toolbox
         Return "file:///" + (TempPath() + My.Settings.ImagePath).Replace("\", "/") + ""
     End Function
 
+    ''' <summary>
+    ''' The portal address the designer opens without asking; empty until one is saved.
+    ''' </summary>
+    Public Shared Property PreferredUrl() As String
+        Get
+            Return My.Settings.PreferredUrl
+        End Get
+        Set(ByVal value As String)
+            My.Settings.PreferredUrl = value
+            My.Settings.Save()
+        End Set
+    End Property
+
     Public Shared Function GetRecentSites() As String()
         ' Creates the collection when the setting is missing, so callers get an empty array
         ' instead of Nothing.

@@ -2,6 +2,7 @@ Imports System.Drawing
 Imports System.Drawing.Drawing2D
 Imports System.Windows.Forms
 
+Namespace ImageOperations
 Public Class TopGlowOperation : Inherits ImageOperationBase
 
     Private _color As Color
@@ -29,3 +30,4 @@ Public Class TopGlowOperation : Inherits ImageOperationBase
         g.FillRectangle(br2, 0, CInt(b.Height / _heightratio), b.Width, b.Height - CInt(b.Height / _heightratio))
     End Sub
 End Class
+End Namespace
