@@ -318,6 +318,7 @@ Public Class CommandFactory
 		' Border width counts twice because it sits on both sides. For example, going from 1
 		' to 3 gives (1 - 3) * 2 = -4, which takes 4 off this width and adds 4 to the outline.
 		newWidth += (oldBorder - Width) * 2
+		list.Add(New CssCommand(files(CssFileType.SkinLayout), "#Content", "width", newWidth))
 
 		Dim newOutlineWidth = CInt(files(CssFileType.SkinLayout).GetCssValue("#SkinOutline", "width").Value)
 		newOutlineWidth -= (oldBorder - Width) * 2

@@ -148,6 +148,7 @@ Public Class Toolbox
     Public Shared Sub RemoveRecentTheme(ByVal Theme As String, ByVal Path As String)
         Dim entry As String = Theme + ";" + Path
         My.Settings.RecentThemes.Remove(entry)
+        My.Settings.Save()
     End Sub
 
 

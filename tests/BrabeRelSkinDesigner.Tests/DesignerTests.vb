@@ -56,6 +56,7 @@ Public Class DesignerTests
         Designer.PageBorderStyle = "dashed"
         Assert.Matches("border-color: #123456;\s+border-style: dashed;\s+border-width: 3px;", Rule("SkinLayout.css", "#SkinContent"))
         Assert.Contains("width: 807px;", Rule("SkinLayout.css", "#SkinOutline"))
+        Assert.Contains("width: 777px;", Rule("SkinLayout.css", "#Content"))
 
         Designer.HeaderColor = Ink
         Assert.Equal(20, Toolbox.GetImageHeight("header_bkg.gif"))

@@ -115,6 +115,7 @@ Public Class ToolboxTests
         Assert.False(themes.ContainsKey("T1"))
         Assert.Equal("T5", themes.Keys.Last)
         Toolbox.RemoveRecentTheme("T5", "/t5.wsd")
+        Business.My.MySettings.Default.Reload()
         Assert.False(Toolbox.GetRecentThemes().ContainsKey("T5"))
         Business.My.MySettings.Default.RecentThemes.Clear()
     End Sub
