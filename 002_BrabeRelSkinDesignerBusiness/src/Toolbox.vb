@@ -121,9 +121,9 @@ Public Class Toolbox
 
             For Each item As String In My.Settings.RecentThemes
                 ' Entries are stored as "theme;path"; text after a second semicolon is
-                ' dropped, an entry without one throws, and a repeated theme name makes Add
-                ' throw.
-                dict.Add(item.Split(";")(0), item.Split(";")(1))
+                ' dropped, an entry without one throws, and a repeated theme name keeps the
+                ' later entry's path.
+                dict(item.Split(";")(0)) = item.Split(";")(1)
             Next
 
             Return dict

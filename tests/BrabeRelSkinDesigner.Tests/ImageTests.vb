@@ -121,6 +121,17 @@ Public Class ToolboxTests
     End Sub
 
     <Fact>
+    Public Sub RecentThemesOfOneNameKeepTheLaterPath()
+        Toolbox.GetRecentThemes()
+        Business.My.MySettings.Default.RecentThemes.Clear()
+        Toolbox.AddRecentTheme("Ocean", "/a.wsd")
+        Toolbox.AddRecentTheme("Ocean", "/b.wsd")
+        Dim themes = Toolbox.GetRecentThemes()
+        Assert.Equal("/b.wsd", themes.Single.Value)
+        Business.My.MySettings.Default.RecentThemes.Clear()
+    End Sub
+
+    <Fact>
     Public Sub RecentSitesAreNotRepeated()
         Toolbox.GetRecentSites()
         Business.My.MySettings.Default.RecentSites.Clear()

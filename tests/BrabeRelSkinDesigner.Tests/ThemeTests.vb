@@ -101,4 +101,19 @@ Public Class ThemeTests
         Assert.Equal(File.ReadAllBytes(replacement), File.ReadAllBytes(image))
     End Sub
 
+    <Fact>
+    Public Sub DefaultRestoresABlankDocumentBackground()
+        Dim own = Path.Combine(Folder, "own.png")
+        Using b As New Bitmap(4, 4)
+            b.Save(own, Imaging.ImageFormat.Png)
+        End Using
+        Designer.DocumentBackgroundImage = own
+        Dim image = ImageFolder + "docbackground.png"
+
+        CommandManager.Instance.ExecuteCommand(New DefaultIconCommand(image))
+        Assert.Equal(File.ReadAllBytes("ThemeTemplates/1.0.2/App_Themes/Default/images/docbackground.png"), File.ReadAllBytes(image))
+        CommandManager.Instance.Undo()
+        Assert.Equal(File.ReadAllBytes(own), File.ReadAllBytes(image))
+    End Sub
+
 End Class
