@@ -616,11 +616,14 @@ Public Class frmMain
     Private Sub btnSave_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles btnSave.OnExecute
         Me.Cursor = Cursors.WaitCursor
         ' With _enablevents off, the CssChanged and ImagingChanged handlers leave the preview
-        ' alone while the designer saves.
+        ' alone while the designer saves; a failed save turns them back on as well.
         _enablevents = False
-        _designer.Save()
-        _enablevents = True
-        Me.Cursor = Cursors.Default
+        Try
+            _designer.Save()
+        Finally
+            _enablevents = True
+            Me.Cursor = Cursors.Default
+        End Try
     End Sub
 
     ''' <summary>

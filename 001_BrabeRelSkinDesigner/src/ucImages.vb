@@ -19,6 +19,11 @@ Public Class ucImages
 
     Public Sub UpdateImages(ByVal Images As System.Collections.Generic.List(Of String))
         flpImages.SuspendLayout()
+        ' The old icons let go of their pictures and windows.
+        Unload()
+        For Each ct As Control In flpImages.Controls.Cast(Of Control).ToList
+            ct.Dispose()
+        Next
         flpImages.Controls.Clear()
         Dim processed As List(Of String) = New List(Of String)
 
@@ -54,8 +59,7 @@ Public Class ucImages
         Dim loc As String = _selecteditem.pb.ImageLocation
         pbFilePreview.ImageLocation = loc
         Dim filetype As String = System.IO.Path.GetExtension(loc)
-        ' A location with no extension gives an empty string, and Substring(1) then throws.
-        filetype = filetype.Substring(1) 'remove the period
+        filetype = filetype.TrimStart("."c) 'remove the period
         lblFileType.Text = filetype.ToUpper + " File"
         lblFileName.Text = System.IO.Path.GetFileName(loc)
         Dim bp As Bitmap = New Bitmap(_selecteditem.pb.ImageLocation)
@@ -120,12 +124,14 @@ Public Class ucImages
         If ofdIcon.ShowDialog = Windows.Forms.DialogResult.OK Then
             CommandManager.Instance.ExecuteCommand(New ReplaceImageCommand(_selecteditem.Tag, ofdIcon.FileName))
             _selecteditem.RefreshPicture()
+            SetPreview()
         End If
     End Sub
 
     Private Sub btnDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDefault.Click
         CommandManager.Instance.ExecuteCommand(New DefaultIconCommand(_selecteditem.Tag))
         _selecteditem.RefreshPicture()
+        SetPreview()
     End Sub
 
     Private Sub btnDefault_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDefault.MouseEnter

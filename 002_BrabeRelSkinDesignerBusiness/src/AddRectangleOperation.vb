@@ -20,7 +20,9 @@ Public Class AddRectangleOperation : Inherits ImageOperationBase
         Dim b2 As New Bitmap(b.Width, b.Height + _rect.Height)
         g = Graphics.FromImage(b2)
         g.DrawImage(b, 0, 0)
-        g.FillRectangle(New SolidBrush(_color), New Rectangle(_rect.X, _rect.Y + b.Height, _rect.Width, _rect.Height))
+        Using br As New SolidBrush(_color)
+            g.FillRectangle(br, New Rectangle(_rect.X, _rect.Y + b.Height, _rect.Width, _rect.Height))
+        End Using
         ' Both references are replaced, so later operations draw on the enlarged bitmap.
         b = b2
     End Sub

@@ -34,9 +34,10 @@ Public Class BorderOperation : Inherits ImageOperationBase
             End Select
             ' A pen is centred on its line. A left or top line at 0 therefore shows about half its
             ' width, while right and bottom lines sit at size pixels in from the edge.
-            Dim p As New Pen(_color)
-            p.Width = _size
-            g.DrawLine(p, p1, p2)
+            Using p As New Pen(_color)
+                p.Width = _size
+                g.DrawLine(p, p1, p2)
+            End Using
         End If
     End Sub
 

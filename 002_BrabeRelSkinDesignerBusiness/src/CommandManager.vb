@@ -29,8 +29,8 @@ Public Class CommandManager
         _iscommandatomic = False
         If _atomiccommand IsNot Nothing Then
             ' The composite becomes one history entry and runs its children in the order they were
-            ' added.
-            ExecuteCommand(_atomiccommand)
+            ' added. It is built anew from them, so their change events are handed on.
+            ExecuteCommand(New CompositeCommand(_atomiccommand.Commands))
         End If
     End Sub
 
@@ -133,8 +133,9 @@ Public Class CompositeCommand
         Next
     End Sub
     Friend Overrides Sub Undo()
-        For Each c As CommandBase In _Commands
-            c.Undo()
+        ' Last done, first undone, so a value changed twice gets back its first state.
+        For i As Integer = _Commands.Count - 1 To 0 Step -1
+            _Commands(i).Undo()
         Next
     End Sub
 End Class

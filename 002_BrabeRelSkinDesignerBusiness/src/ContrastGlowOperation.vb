@@ -23,9 +23,12 @@ Public Class ContrastGlowOperation : Inherits ImageOperationBase
         Dim lgbb1 As New LinearGradientBrush(New Rectangle(0, 0, 1, b.Height / 2), ltop, lbottom, LinearGradientMode.Vertical)
         Dim lgbb2 As New LinearGradientBrush(New Rectangle(b.Height / 2 + 1, 0, 1, b.Height / 2), dbottom, dtop, LinearGradientMode.Vertical)
 
-        ' Height / 2 is a Double rounded to even on conversion: 25 gives 12 and 27 gives 14.
+        ' Height / 2 is a Double rounded to even on conversion: 25 gives 12 and 27 gives 14. The
+        ' lower half takes the rows left, so 25 gives 12 and 13.
         g.FillRectangle(lgbb1, New Rectangle(0, 0, b.Width, b.Height / 2))
-        g.FillRectangle(lgbb2, New Rectangle(0, b.Height / 2, b.Width, b.Height / 2))
+        g.FillRectangle(lgbb2, New Rectangle(0, b.Height / 2, b.Width, b.Height - CInt(b.Height / 2)))
+        lgbb1.Dispose()
+        lgbb2.Dispose()
     End Sub
 
 End Class

@@ -15,9 +15,9 @@ Friend Class DefaultCssCommand
         Else
 
             ' remove value
-            Dim value As String = _file.GetCssValue(_selector, _declaration, _term).Value
+            Dim value As String = _file.GetCssValue(_selector, _declaration, _term)?.Value
             ' With no default to restore, the property is dropped instead, passing its current
-            ' value at this term.
+            ' value at this term; where it has none, nothing is dropped.
             _file.RemoveCssValue(_selector, _declaration, value)
         End If
     End Sub

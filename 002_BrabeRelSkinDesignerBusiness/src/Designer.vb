@@ -675,10 +675,12 @@ Public Class Designer
     End Sub
 
     ''' <summary>
-    ''' Only calls ThemeManager.Cleanup. Edits not saved are not written first.
+    ''' Calls ThemeManager.Cleanup and stops listening to the command manager. Edits not saved are
+    ''' not written first.
     ''' </summary>
     Public Sub CloseTheme()
         ThemeManager.Cleanup(False)
+        _commgr = Nothing
     End Sub
 
     ''' <summary>

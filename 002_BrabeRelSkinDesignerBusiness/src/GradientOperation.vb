@@ -16,8 +16,9 @@ Public Class GradientOperation : Inherits ImageOperationBase
     End Sub
 
     Public Overrides Sub ExecuteExtension(ByRef g As Graphics, ByRef b As Bitmap)
-        Dim br As New LinearGradientBrush(New Rectangle(0, 0, b.Width, b.Height), _color, _color2, LinearGradientMode.Vertical)
-        g.FillRectangle(br, New Rectangle(0, 0, b.Width, b.Height))
+        Using br As New LinearGradientBrush(New Rectangle(0, 0, b.Width, b.Height), _color, _color2, LinearGradientMode.Vertical)
+            g.FillRectangle(br, New Rectangle(0, 0, b.Width, b.Height))
+        End Using
     End Sub
 End Class
 

@@ -42,10 +42,11 @@ Public MustInherit Class ImageCommandBase : Inherits CommandBase
                 'using Octree to reduce number of colours
                 Dim q As New OctreeQuantizer(255, 8)
                 Using tempimg As Bitmap = q.Quantize(b)
-                    ' A failed save here is ignored, and the change event below is still raised.
+                    ' A failed save is handed on, and the change event below is not raised.
                     Try
                         tempimg.Save(Toolbox.TempPath + My.Settings.ImagePath + _imagename, f)
                     Catch ex As Exception
+                        Throw
                     End Try
                 End Using
             End Using

@@ -25,21 +25,25 @@ Public Class LeftMenuHeaderImageCommand : Inherits NewImageCommand
         ' bottom.
         Dim lgbb2 As New LinearGradientBrush(r, _titlecolor, _color, LinearGradientMode.Vertical)
         g.FillRectangle(lgbb2, 0, 0, 200, 43)
+        lgbb2.Dispose()
 
+        Dim border As New SolidBrush(_bordercolor)
         ' Left line
-        g.FillRectangle(New SolidBrush(_bordercolor), 0, 0, 1, 43)
+        g.FillRectangle(border, 0, 0, 1, 43)
         ' Top line
-        g.FillRectangle(New SolidBrush(_bordercolor), 0, 0, 200, 1)
+        g.FillRectangle(border, 0, 0, 200, 1)
         ' Right line
-        g.FillRectangle(New SolidBrush(_bordercolor), 199, 0, 1, 43)
+        g.FillRectangle(border, 199, 0, 1, 43)
 
         ' Separator at row 24, inset 4 pixels on each side: 4 + 192 + 4 = 200.
-        g.FillRectangle(New SolidBrush(_bordercolor), 4, 24, 192, 1)
+        g.FillRectangle(border, 4, 24, 192, 1)
+        border.Dispose()
 
         ' The lower band covers rows 26 to 42 (17 rows).
         r = New Rectangle(4, 26, 192, 17)
         lgbb2 = New LinearGradientBrush(r, _gradientcolor, _color, LinearGradientMode.Vertical)
         g.FillRectangle(lgbb2, 4, 26, 192, 17)
+        lgbb2.Dispose()
 
     End Sub
 

@@ -14,7 +14,7 @@ Public MustInherit Class NewImageCommand : Inherits ImageCommandBase
 
     ''' <summary>
     ''' Creates a fresh 32-bit ARGB bitmap, lets the subclass draw on it, and saves it. Any
-    ''' exception is swallowed, so nothing is saved and no event is raised.
+    ''' exception is handed on to the caller, so nothing is saved and no event is raised.
     ''' </summary>
     Protected NotOverridable Overrides Sub ExecuteCommand()
         Try
@@ -27,6 +27,7 @@ Public MustInherit Class NewImageCommand : Inherits ImageCommandBase
             ManipulateBitmap()
             SaveBitmap()
         Catch ex As Exception
+            Throw
         Finally
             ' Both objects are disposed even when drawing or saving fails.
             If g IsNot Nothing Then

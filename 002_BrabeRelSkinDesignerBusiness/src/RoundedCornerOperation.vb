@@ -86,10 +86,15 @@ Public Class RoundedCornerOperation : Inherits ImageOperationBase
             path.AddLine(p4, p1)
             path.Flatten()
             g.SetClip(path)
-            g.FillRectangle(New SolidBrush(_backgroundcolor), 0, 0, _width, _height)
+            Using br As New SolidBrush(_backgroundcolor)
+                g.FillRectangle(br, 0, 0, _width, _height)
+            End Using
             g.ResetClip()
+            path.Dispose()
 
-            g.DrawArc(New Pen(_color), x, y, _radius, _radius, arc, 90)
+            Using p As New Pen(_color)
+                g.DrawArc(p, x, y, _radius, _radius, arc, 90)
+            End Using
 
         End If
 

@@ -155,7 +155,7 @@ Public Class Toolbox
     Public Shared Sub AddRecentSite(ByVal Site As String)
         ' An entry already in the list stays where it is rather than moving to the end.
         If My.Settings.RecentSites.Contains(Site.ToLower) = False Then
-            My.Settings.RecentSites.Add(Site)
+            My.Settings.RecentSites.Add(Site.ToLower)
             If (My.Settings.RecentSites.Count > 10) Then
                 My.Settings.RecentSites.RemoveAt(0)
             End If
@@ -196,7 +196,9 @@ Public Class Toolbox
         ' The caller owns the returned bitmap and must dispose it.
         Dim bit As New Bitmap(Width, Height)
         Dim grap As Graphics = Graphics.FromImage(bit)
-        grap.FillRectangle(New SolidBrush(color), New Rectangle(0, 0, Width, Height))
+        Using br As New SolidBrush(color)
+            grap.FillRectangle(br, New Rectangle(0, 0, Width, Height))
+        End Using
         grap.Dispose()
         Return bit
     End Function

@@ -22,12 +22,16 @@ Public Class TopGlowOperation : Inherits ImageOperationBase
     Public Overrides Sub ExecuteExtension(ByRef g As Graphics, ByRef b As Bitmap)
         ' The top Height / ratio rows fade from a lighter tint to the colour, and the rest is
         ' solid. For example, height 40 with ratio 4 gives gradient rows 0 to 9 and solid rows 10
-        ' to 39.
-        Dim br As New LinearGradientBrush(New Rectangle(0, 0, b.Width, CInt(b.Height / _heightratio)), ControlPaint.Light(_color, 1), _color, LinearGradientMode.Vertical)
-        g.FillRectangle(br, New Rectangle(0, 0, b.Width, CInt(b.Height / _heightratio)))
+        ' to 39. An image too low for one gradient row is solid.
+        If CInt(b.Height / _heightratio) > 0 Then
+            Using br As New LinearGradientBrush(New Rectangle(0, 0, b.Width, CInt(b.Height / _heightratio)), ControlPaint.Light(_color, 1), _color, LinearGradientMode.Vertical)
+                g.FillRectangle(br, New Rectangle(0, 0, b.Width, CInt(b.Height / _heightratio)))
+            End Using
+        End If
 
-        Dim br2 As New SolidBrush(_color)
-        g.FillRectangle(br2, 0, CInt(b.Height / _heightratio), b.Width, b.Height - CInt(b.Height / _heightratio))
+        Using br2 As New SolidBrush(_color)
+            g.FillRectangle(br2, 0, CInt(b.Height / _heightratio), b.Width, b.Height - CInt(b.Height / _heightratio))
+        End Using
     End Sub
 End Class
 End Namespace

@@ -75,8 +75,10 @@ Public Class CssFileTests
         css.SetCssValue("A", "cursor", "pointer")
         CommandManager.Instance.ExecuteCommand(New DefaultCssCommand(css, "A", "color"))
         CommandManager.Instance.ExecuteCommand(New DefaultCssCommand(css, "A", "cursor"))
+        CommandManager.Instance.ExecuteCommand(New DefaultCssCommand(css, "A", "clip"))
         Assert.Equal("#0153A4", css.GetCssValue("A", "color").Value)
         Assert.Null(css.GetCssValue("A", "cursor"))
+        Assert.Null(css.GetCssValue("A", "clip"))
     End Sub
 
 End Class
@@ -114,11 +116,17 @@ Public Class CommandManagerTests
     <Fact>
     Public Sub AtomicCommandIsUndoneAtOnce()
         CommandManager.Instance.ExecuteCommand(Command(1))
+        Dim changes = 0
+        Dim count As CommandManager.CssChangedEventHandler = Sub(s, e) changes += 1
+        AddHandler CommandManager.Instance.CssChanged, count
         CommandManager.Instance.StartAtomicCommand()
         CommandManager.Instance.ExecuteCommand(Command(2))
+        CommandManager.Instance.ExecuteCommand(Command(3))
         CommandManager.Instance.ExecuteCommand(New CssCommand(css, "A", "color", "#FFFFFF"))
         Assert.Equal("1", css.GetCssValue("A", "z-index").Value)
         CommandManager.Instance.EndAtomicCommand()
+        RemoveHandler CommandManager.Instance.CssChanged, count
+        Assert.Equal(3, changes)
         Assert.Equal("#FFFFFF", css.GetCssValue("A", "color").Value)
         CommandManager.Instance.Undo()
         Assert.Equal("1", css.GetCssValue("A", "z-index").Value)

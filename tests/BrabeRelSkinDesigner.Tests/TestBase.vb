@@ -38,7 +38,7 @@ Public MustInherit Class ThemeTestBase
     End Function
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
-        ThemeManager.Cleanup(False)
+        Designer.CloseTheme()
         Directory.Delete(Folder, True)
     End Sub
 End Class

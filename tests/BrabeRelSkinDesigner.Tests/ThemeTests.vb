@@ -42,6 +42,16 @@ Public Class ThemeTests
         Designer = New Designer(ThemeFile, "Test")
         Assert.Equal(30, Designer.Offset)
         Assert.Contains("margin-top: 30px;", Rule("SkinLayout.css", "#SkinOutline"))
+
+        ' A save that fails, here into a folder that is gone, leaves frmMain taking changes again.
+        Const Hidden = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim form As New frmMain With {._designer = New Designer(Path.Combine(Folder, "gone", "theme.wsd"), "Test")}
+        Dim save = GetType(frmMain).GetMethod("btnSave_OnExecute", Hidden)
+        Assert.Throws(Of Reflection.TargetInvocationException)(Function() save.Invoke(form, {Nothing, Nothing, Nothing}))
+        form._designer.CloseTheme()
+        Assert.True(CBool(GetType(frmMain).GetField("_enablevents", Hidden).GetValue(form)))
+        Assert.Equal(Cursors.Default, form.Cursor)
+        form.Dispose()
     End Sub
 
     <Fact>
