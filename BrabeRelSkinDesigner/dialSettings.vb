@@ -8,7 +8,7 @@ Public Class dialSettings
         Me.Close()
     End Sub
 
-    Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNewTheme.Clicked
+    Private Sub btnNewTheme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNewTheme.Clicked
         ' Cancelling either the name prompt or the save dialog leaves this form open with no
         ' designer.
         If dialThemeName.ShowDialog() = Windows.Forms.DialogResult.OK Then

@@ -9,7 +9,7 @@ Public Class frmMain
 
 
     Public WithEvents _designer As Designer
-    WithEvents b As ucBrowser
+    WithEvents _browser As ucBrowser
     ''' <summary>
     ''' Mirrors chkManageIcons; when False, page loads do not refresh the image panel.
     ''' </summary>
@@ -119,7 +119,7 @@ Public Class frmMain
         InitializeComponent()
     End Sub
 
-    Private Sub Form1_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub frmMain_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' Modifiers must equal Control alone, so Ctrl+Shift+Z does nothing. KeyPreview, set in the
         ' designer, lets the form see these keys while a child control has focus.
         If e.Modifiers = System.Windows.Forms.Keys.Control Then
@@ -131,7 +131,7 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
         'cbTopMenuSplitterWidth
         cbTopMenuSplitterWidth.RepresentativeString = "XXX"
@@ -190,22 +190,22 @@ Public Class frmMain
         ' An empty preferred URL means asking for one; cancelling that dialog also closes the
         ' form.
         If Toolbox.PreferredUrl <> "" Then
-            b = New ucBrowser(Toolbox.PreferredUrl)
+            _browser = New ucBrowser(Toolbox.PreferredUrl)
         Else
 
             If dialUrl.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
                 Me.Close()
                 Exit Sub
             End If
-            b = New ucBrowser(dialUrl.Url)
+            _browser = New ucBrowser(dialUrl.Url)
         End If
 
 
-        ' The ribbon framework starts only once _designer and b exist, so command handlers fired
+        ' The ribbon framework starts only once _designer and _browser exist, so command handlers fired
         ' after this point find both set.
         _ribbon.InitFramework(Me)
 
-        ' Listeners to loaded run before the control values are loaded and before b is added to
+        ' Listeners to loaded run before the control values are loaded and before _browser is added to
         ' the form.
         RaiseEvent loaded()
         LoadAllValues()
@@ -238,10 +238,10 @@ Public Class frmMain
     End Sub
 
     Sub InitialiseControls()
-        b.Location = New Drawing.Point(0, 0)
+        _browser.Location = New Drawing.Point(0, 0)
 
-        scbrowserSidePanel.Panel1.Controls.Add(b)
-        b.Dock = DockStyle.Fill
+        scbrowserSidePanel.Panel1.Controls.Add(_browser)
+        _browser.Dock = DockStyle.Fill
 
         ' The top menu width boxes are filled here rather than with InitComboBox, but the rule is
         ' the same: eleven items, 0 to 10, so the index equals the width.
@@ -263,17 +263,17 @@ Public Class frmMain
 
     End Sub
 
-    Public Sub BrowserLoaded(ByVal Sender As Object, ByVal e As EventArgs) Handles b.BrowserLoaded
+    Public Sub BrowserLoaded(ByVal Sender As Object, ByVal e As EventArgs) Handles _browser.BrowserLoaded
 
         ' Every stored rule is reapplied whenever the browser reports a load, so the preview
         ' matches the designer after each page load. _handlecommands is set only at the end and is
         ' never cleared again.
         For Each toapply In _designer.AllCss
-            b.ApplyCss(toapply.Key, toapply.Value)
+            _browser.ApplyCss(toapply.Key, toapply.Value)
         Next
         AssignRedoUndo()
         If _updateimages Then
-            UcImages1.UpdateImages(b.Images)
+            UcImages1.UpdateImages(_browser.Images)
         End If
         _handlecommands = True
     End Sub
@@ -308,7 +308,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub Form1_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub frmMain_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         UcImages1.Unload()
         ' _designer is Nothing when the settings dialog was cancelled.
         If _designer IsNot Nothing Then
@@ -401,7 +401,7 @@ Public Class frmMain
         SetColorIcons(cpFooterLink)
     End Sub
 
-    Private Sub cpTopMenu_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cpTopMenuColor.OnExecute
+    Private Sub cpTopMenuColor_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cpTopMenuColor.OnExecute
         SetColorIcons(cpTopMenuColor)
         _designer.TopMenuBackgroundColor = cpTopMenuColor.Color
     End Sub
@@ -410,7 +410,7 @@ Public Class frmMain
         SetColorIcons(cpTopMenuRollOverColor)
     End Sub
 
-    Private Sub cbTopMenuSplitterSize_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbTopMenuSplitterWidth.OnExecute
+    Private Sub cbTopMenuSplitterWidth_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbTopMenuSplitterWidth.OnExecute
         _designer.TopMenuSplitterWidth = cbTopMenuSplitterWidth.SelectedItem
     End Sub
     Private Sub cpTopMenuSplitterColor_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cpTopMenuSplitterColor.OnExecute
@@ -418,7 +418,7 @@ Public Class frmMain
         SetColorIcons(cpTopMenuSplitterColor)
     End Sub
 
-    Private Sub cbTopMenuTopBorderSize_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbTopMenuTopBorderWidth.OnExecute
+    Private Sub cbTopMenuTopBorderWidth_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbTopMenuTopBorderWidth.OnExecute
         _designer.TopMenuTopBorderWidth = cbTopMenuTopBorderWidth.SelectedItem
     End Sub
     Private Sub cpTopMenuTopBorderColor_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cpTopMenuTopBorderColor.OnExecute
@@ -426,7 +426,7 @@ Public Class frmMain
         SetColorIcons(cpTopMenuTopBorderColor)
     End Sub
 
-    Private Sub cbTopMenuBottomBorderSize_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbTopMenuBottomBorderWidth.OnExecute
+    Private Sub cbTopMenuBottomBorderWidth_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbTopMenuBottomBorderWidth.OnExecute
         _designer.TopMenuBottomBorderWidth = cbTopMenuBottomBorderWidth.SelectedItem
     End Sub
     Private Sub cpTopMenuBottomBorderColor_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cpTopMenuBottomBorderColor.OnExecute
@@ -438,7 +438,7 @@ Public Class frmMain
         ' index 10 is 50, and the last index, 35, is 100.
         _designer.TopMenuHeight = cbTopMenuHeight.SelectedItem * 2 + 30
     End Sub
-    Private Sub cbGlowMode_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbTopMenuGlowMode.OnExecute
+    Private Sub cbTopMenuGlowMode_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbTopMenuGlowMode.OnExecute
         ' The raw index is stored, so the label order in FillGlowModeGallery defines the value: 0
         ' is Gradient and 7 is Solid. Reordering that list changes what every glow mode handler
         ' stores.
@@ -452,7 +452,7 @@ Public Class frmMain
         _designer.TopMenuFontHoverColor = cpTopMenuFontHoverColor.Color
         SetColorIcons(cpTopMenuFontHoverColor)
     End Sub
-    Private Sub cpSecondaryMenu_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cpSecondaryMenuBackgroundColor.OnExecute
+    Private Sub cpSecondaryMenuBackgroundColor_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cpSecondaryMenuBackgroundColor.OnExecute
         SetColorIcons(cpSecondaryMenuBackgroundColor)
         _designer.SecondaryMenuBackgroundColor = cpSecondaryMenuBackgroundColor.Color
     End Sub
@@ -527,11 +527,11 @@ Public Class frmMain
         SetColorIcons(cpPageBackgroundColor)
     End Sub
 
-    Private Sub spOffset_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbOffset.OnExecute
+    Private Sub cbOffset_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbOffset.OnExecute
         ' The offset list runs 0 to 50 in steps of 5, so index 3 means 15.
         _designer.Offset = cbOffset.SelectedItem * 5
     End Sub
-    Private Sub spPadding_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbPadding.OnExecute
+    Private Sub cbPadding_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbPadding.OnExecute
         ' The padding list runs 0 to 9 with step 1, so the index is the padding.
         _designer.Padding = cbPadding.SelectedItem
     End Sub
@@ -547,7 +547,7 @@ Public Class frmMain
         _designer.PageBorderColor = cpPageBorderColor.Color
         SetColorIcons(cpPageBorderColor)
     End Sub
-    Private Sub spPageBorderWidth_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbPageBorderWidth.OnExecute
+    Private Sub cbPageBorderWidth_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cbPageBorderWidth.OnExecute
         ' The width list runs 0 to 10 with step 1, so the index is the width.
         _designer.PageBorderWidth = cbPageBorderWidth.SelectedItem
     End Sub
@@ -569,7 +569,7 @@ Public Class frmMain
     Private Sub chkContainerRoundedCorners_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles chkContainerRoundedCorners.OnExecute
         _designer.ContainerRoundedCorners = chkContainerRoundedCorners.BooleanValue
     End Sub
-    Private Sub BreadCrumbBackgroundColor_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cpBreadCrumbBackgroundColor.OnExecute
+    Private Sub cpBreadCrumbBackgroundColor_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles cpBreadCrumbBackgroundColor.OnExecute
         SetColorIcons(cpBreadCrumbBackgroundColor)
         _designer.BreadCrumbBackgroundColor = cpBreadCrumbBackgroundColor.Color
     End Sub
@@ -633,18 +633,18 @@ Public Class frmMain
     Private Sub btnExit_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles btnExit.OnExecute
         End
     End Sub
-    Private Sub btnManageIcons_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles chkManageIcons.OnExecute
+    Private Sub chkManageIcons_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles chkManageIcons.OnExecute
         ' Unticking hides the image panel and stops image refreshes on later page loads. Ticking
         ' it again refreshes the panel from the images currently in the browser.
         scbrowserSidePanel.Panel2Collapsed = Not chkManageIcons.BooleanValue
         _updateimages = chkManageIcons.BooleanValue
         If _updateimages Then
-            UcImages1.UpdateImages(b.Images)
+            UcImages1.UpdateImages(_browser.Images)
         End If
     End Sub
 
     Private Sub chkStatusBar_OnExecute(key As PropertyKeyRef, currentValue As PropVariantRef, commandExecutionProperties As IUISimplePropertySet) Handles chkStatusBar.OnExecute
-        b.StatusBarVisible = chkStatusBar.BooleanValue
+        _browser.StatusBarVisible = chkStatusBar.BooleanValue
     End Sub
 
     Private Sub btnExport_OnExecute(key As RibbonLib.Interop.PropertyKeyRef, currentValue As RibbonLib.Interop.PropVariantRef, commandExecutionProperties As RibbonLib.Interop.IUISimplePropertySet) Handles btnExport.OnExecute
@@ -660,7 +660,7 @@ Public Class frmMain
         ' Changes raised while saving are not applied to the preview. The undo and redo buttons
         ' are refreshed on every change that is applied.
         If _enablevents Then
-            b.ApplyCss(e.Name, e.Text)
+            _browser.ApplyCss(e.Name, e.Text)
             AssignRedoUndo()
         End If
 
@@ -670,7 +670,7 @@ Public Class frmMain
         If _enablevents Then
             ' Imaging changes reload the page instead of applying CSS; any load reported through
             ' BrowserLoaded reapplies all stored CSS.
-            b.Renavigate()
+            _browser.Renavigate()
         End If
     End Sub
 

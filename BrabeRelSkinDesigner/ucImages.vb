@@ -116,7 +116,7 @@ Public Class ucImages
         Next
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReplace.Click
+    Private Sub btnReplace_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReplace.Click
         Dim ext As String = Path.GetExtension(_selecteditem.Tag)
         ' Restricts the choice to the selected image's type, e.g. ".png" gives ".png-files|*.png".
         ofdIcon.Filter = ext + "-files|*" + ext
