@@ -194,9 +194,9 @@ Public Class CommandFactory
 
 		' Side pieces are 6px wide and the center is 1px so it can tile. All three are 27px
 		' tall, so they have to line up.
-		Dim header_left As New ImageOperationsCommand("module_header_left.gif", 6, 27, headerLeftList.ToArray)
+		Dim headerLeft As New ImageOperationsCommand("module_header_left.gif", 6, 27, headerLeftList.ToArray)
 		Dim headerCenter As New ImageOperationsCommand("module_header_bkg.gif", 1, 27, headerList.ToArray())
-		Dim header_right As New ImageOperationsCommand("module_header_right.gif", 6, 27, headerRightList.ToArray)
+		Dim headerRight As New ImageOperationsCommand("module_header_right.gif", 6, 27, headerRightList.ToArray)
 
 		'fix side borders
 		Dim cssHeaders1 As New CssCommand(files(CssFileType.Containers), ".BrowseContainer .Content", "border", border, 2)
@@ -204,7 +204,7 @@ Public Class CommandFactory
 		Dim cssHeaders3 As New CssCommand(files(CssFileType.Containers), ".LoginContainer .Content", "border", border, 2)
 		Dim cssHeaders4 As New CssCommand(files(CssFileType.Containers), ".PopUpContainer .Content", "border", border)
 
-		Return New CompositeCommand(header_left, headerCenter, header_right, cssHeaders1, cssHeaders2, cssHeaders3, cssHeaders4)
+		Return New CompositeCommand(headerLeft, headerCenter, headerRight, cssHeaders1, cssHeaders2, cssHeaders3, cssHeaders4)
 	End Function
 
 	Friend Function GetPageColorCommand(ByVal Color As System.Drawing.Color) As CommandBase
@@ -225,9 +225,9 @@ Public Class CommandFactory
 		list.Add(New CssCommand(files(CssFileType.Grids), ".NormalGridView .AspNet-GridView table thead tr th", "background", background))
 
 		'change gradients
-		Dim scheduleGradient = New ImageOperations.GradientOperation(ControlPaint.Light(Color, 1), Color)
-		list.Add(New ImageOperationsCommand("content_bkg.gif", 1, 23, scheduleGradient))
-		list.Add(New ImageOperationsCommand("grid_header.gif", 1, 22, scheduleGradient))
+		Dim pageGradient = New ImageOperations.GradientOperation(ControlPaint.Light(Color, 1), Color)
+		list.Add(New ImageOperationsCommand("content_bkg.gif", 1, 23, pageGradient))
+		list.Add(New ImageOperationsCommand("grid_header.gif", 1, 22, pageGradient))
 
 		Return New CompositeCommand(list)
 	End Function
@@ -305,7 +305,7 @@ Public Class CommandFactory
 		list.Add(New CssCommand(files(CssFileType.SkinLayout), "#SkinContent", "border-width", Width & "px"))
 
 		Dim oldBorder As Integer
-		Dim term = CType(files(CssFileType.SkinLayout).GetCssValue("#SkinContent", "border-width"), BoneSoft.CSS.Term)
+		Dim term = files(CssFileType.SkinLayout).GetCssValue("#SkinContent", "border-width")
 		If (term Is Nothing) Then
 			oldBorder = 0
 		Else
@@ -333,7 +333,7 @@ Public Class CommandFactory
 		Dim css13 = New CssCommand(files(CssFileType.SkinLayout), "#SkinContent", "border-style", Style)
 
 		Dim oldBorder As Integer
-		Dim term = CType(files(CssFileType.SkinLayout).GetCssValue("#SkinContent", "border-width"), BoneSoft.CSS.Term)
+		Dim term = files(CssFileType.SkinLayout).GetCssValue("#SkinContent", "border-width")
 		If (term Is Nothing) Then
 			oldBorder = 0
 		Else
@@ -496,10 +496,7 @@ Public Class CommandFactory
 
 	Friend Function GetSecondaryMenuHoverCommand(ByVal Color As System.Drawing.Color, ByVal BackgroundColor As System.Drawing.Color, _
 		ByVal BorderColor As System.Drawing.Color, ByVal RoundedCorners As Boolean, ByVal GlowMode As GlowMode) As CommandBase
-		'header module
-		Dim border As String = Toolbox.GetHexColor(BorderColor)
-
-		Dim headerLeftList As New List(Of ImageOperationBase)
+		Dim hoverList As New List(Of ImageOperationBase)
 
 		'header
 		Dim currentGlow = GlowFactory.GetGlowOperation(Color, GlowMode)
@@ -511,16 +508,16 @@ Public Class CommandFactory
 
 		' The whole item is a single 190x25 image with all four borders. Rounded mode adds
 		' radius-6 corners on all four sides after the borders.
-		headerLeftList.AddRange(New ImageOperationBase() {currentGlow, leftBorderOperation, bottomBorderOperation, topBorderOperation, rightBorderOperation})
+		hoverList.AddRange(New ImageOperationBase() {currentGlow, leftBorderOperation, bottomBorderOperation, topBorderOperation, rightBorderOperation})
 
 		If (RoundedCorners) Then
-			headerLeftList.Add(New RoundedCornerOperation(6, BackgroundColor, BorderColor, CornerType.LeftTop))
-			headerLeftList.Add(New RoundedCornerOperation(6, BackgroundColor, BorderColor, CornerType.RightTop))
-			headerLeftList.Add(New RoundedCornerOperation(6, BackgroundColor, BorderColor, CornerType.LeftBottom))
-			headerLeftList.Add(New RoundedCornerOperation(6, BackgroundColor, BorderColor, CornerType.RightBottom))
+			hoverList.Add(New RoundedCornerOperation(6, BackgroundColor, BorderColor, CornerType.LeftTop))
+			hoverList.Add(New RoundedCornerOperation(6, BackgroundColor, BorderColor, CornerType.RightTop))
+			hoverList.Add(New RoundedCornerOperation(6, BackgroundColor, BorderColor, CornerType.LeftBottom))
+			hoverList.Add(New RoundedCornerOperation(6, BackgroundColor, BorderColor, CornerType.RightBottom))
 		End If
 
-		Return New ImageOperationsCommand("left_menu_hover_bkg.gif", 190, 25, headerLeftList.ToArray)
+		Return New ImageOperationsCommand("left_menu_hover_bkg.gif", 190, 25, hoverList.ToArray)
 	End Function
 
 	Friend Function GetSecondaryMenuTitleFontCommand(ByVal Size As Integer, ByVal Family As String, ByVal Bold As Boolean, _

@@ -20,20 +20,20 @@ Public Class LeftMenuHeaderImageCommand : Inherits NewImageCommand
     End Sub
 
     Public Overrides Sub ManipulateBitmap()
-        Dim r As New Rectangle(0, 0, 200, 43)
+        Dim r As New Rectangle(0, 0, _width, _height)
         ' The whole background fades from the title colour at the top to the base colour at the
         ' bottom.
         Dim lgbb2 As New LinearGradientBrush(r, _titlecolor, _color, LinearGradientMode.Vertical)
-        g.FillRectangle(lgbb2, 0, 0, 200, 43)
+        g.FillRectangle(lgbb2, 0, 0, _width, _height)
         lgbb2.Dispose()
 
         Dim border As New SolidBrush(_bordercolor)
         ' Left line
-        g.FillRectangle(border, 0, 0, 1, 43)
+        g.FillRectangle(border, 0, 0, 1, _height)
         ' Top line
-        g.FillRectangle(border, 0, 0, 200, 1)
+        g.FillRectangle(border, 0, 0, _width, 1)
         ' Right line
-        g.FillRectangle(border, 199, 0, 1, 43)
+        g.FillRectangle(border, _width - 1, 0, 1, _height)
 
         ' Separator at row 24, inset 4 pixels on each side: 4 + 192 + 4 = 200.
         g.FillRectangle(border, 4, 24, 192, 1)

@@ -78,7 +78,7 @@ Public Class Toolbox
     End Function
 
     Public Shared Function CssImageDir() As String
-        Return "file:///" + (TempPath() + My.Settings.ImagePath).Replace("\", "/") + ""
+        Return "file:///" + (TempPath() + My.Settings.ImagePath).Replace("\", "/")
     End Function
 
     ''' <summary>
@@ -227,13 +227,13 @@ Public Class Toolbox
 
         If File.Exists(Toolbox.TempPath() + My.Settings.ImagePath + ImageName) Then
             Dim map As New Bitmap(Toolbox.TempPath() + My.Settings.ImagePath + ImageName)
-            Dim col As Integer = map.Height
+            Dim height As Integer = map.Height
             Try
                 map.Dispose()
             Catch ex As Exception
 
             End Try
-            Return col
+            Return height
         End If
         ' Zero is returned when the image file does not exist.
         Return 0

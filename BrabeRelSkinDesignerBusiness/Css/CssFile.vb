@@ -117,19 +117,16 @@ Class CssFile
                 RuleSet = rss(0)
             End If
 
-            Dim Declaration1 As BoneSoft.CSS.Declaration
-            Declaration1 = New BoneSoft.CSS.Declaration
-            Dim Expression1 As BoneSoft.CSS.Expression
-            Expression1 = New BoneSoft.CSS.Expression
-            Dim Term1 As BoneSoft.CSS.Term
-            Term1 = New BoneSoft.CSS.Term
+            Dim newDeclaration As New BoneSoft.CSS.Declaration
+            Dim newExpression As New BoneSoft.CSS.Expression
+            Dim newTerm As New BoneSoft.CSS.Term
 
-            RuleSet.Declarations.Add(Declaration1)
-            Expression1.Terms.Add(Term1)
-            Declaration1.Name = Declaration
-            Declaration1.Expression = Expression1
+            RuleSet.Declarations.Add(newDeclaration)
+            newExpression.Terms.Add(newTerm)
+            newDeclaration.Name = Declaration
+            newDeclaration.Expression = newExpression
 
-            Return Term1
+            Return newTerm
         Else
             Return terms(0).Terms(TermID)
         End If
