@@ -2,8 +2,8 @@ Public MustInherit Class CommandBase
     '
     'Public events raised when css or imaging are changed.
     '
-    Shadows Event CssChanged(ByVal Sender As Object, ByVal E As CssChangedEventArgs)
-    Shadows Event ImagingChanged(ByVal Sender As Object, ByVal E As ImagingChangedEventArgs)
+    Event CssChanged(ByVal Sender As Object, ByVal E As CssChangedEventArgs)
+    Event ImagingChanged(ByVal Sender As Object, ByVal E As ImagingChangedEventArgs)
 
     ''' <summary>
     ''' Because these are Friend MustOverride, only classes in this assembly can derive from

@@ -43,11 +43,7 @@ Public MustInherit Class ImageCommandBase : Inherits CommandBase
                 Dim q As New OctreeQuantizer(255, 8)
                 Using tempimg As Bitmap = q.Quantize(b)
                     ' A failed save is handed on, and the change event below is not raised.
-                    Try
-                        tempimg.Save(Toolbox.TempPath + My.Settings.ImagePath + _imagename, f)
-                    Catch ex As Exception
-                        Throw
-                    End Try
+                    tempimg.Save(Toolbox.TempPath + My.Settings.ImagePath + _imagename, f)
                 End Using
             End Using
         Else

@@ -26,8 +26,6 @@ Public MustInherit Class NewImageCommand : Inherits ImageCommandBase
             g = Graphics.FromImage(b)
             ManipulateBitmap()
             SaveBitmap()
-        Catch ex As Exception
-            Throw
         Finally
             ' Both objects are disposed even when drawing or saving fails.
             If g IsNot Nothing Then
