@@ -23,9 +23,9 @@ Public Class LeftMenuHeaderImageCommand : Inherits NewImageCommand
         Dim r As New Rectangle(0, 0, _width, _height)
         ' The whole background fades from the title colour at the top to the base colour at the
         ' bottom.
-        Dim lgbb2 As New LinearGradientBrush(r, _titlecolor, _color, LinearGradientMode.Vertical)
-        g.FillRectangle(lgbb2, 0, 0, _width, _height)
-        lgbb2.Dispose()
+        Dim gradientBrush As New LinearGradientBrush(r, _titlecolor, _color, LinearGradientMode.Vertical)
+        g.FillRectangle(gradientBrush, 0, 0, _width, _height)
+        gradientBrush.Dispose()
 
         Dim border As New SolidBrush(_bordercolor)
         ' Left line
@@ -41,9 +41,9 @@ Public Class LeftMenuHeaderImageCommand : Inherits NewImageCommand
 
         ' The lower band covers rows 26 to 42 (17 rows).
         r = New Rectangle(4, 26, 192, 17)
-        lgbb2 = New LinearGradientBrush(r, _gradientcolor, _color, LinearGradientMode.Vertical)
-        g.FillRectangle(lgbb2, 4, 26, 192, 17)
-        lgbb2.Dispose()
+        gradientBrush = New LinearGradientBrush(r, _gradientcolor, _color, LinearGradientMode.Vertical)
+        g.FillRectangle(gradientBrush, 4, 26, 192, 17)
+        gradientBrush.Dispose()
 
     End Sub
 

@@ -29,41 +29,41 @@ Public Class RoundedCornerOperation : Inherits ImageOperationBase
         If _radius <> 0 Then
             ' The arc's bounding box is radius by radius, so the curve's actual radius is half of
             ' that. Halving rounds to even.
-            Dim ar As Integer = _radius / 2
+            Dim arcRadius As Integer = _radius / 2
 
-            Dim p1 As Point
+            Dim corner As Point
 
-            Dim p3 As New Point
-            Dim p4 As New Point
+            Dim firstEdgePoint As New Point
+            Dim secondEdgePoint As New Point
 
-            Dim arc As Integer
+            Dim startAngle As Integer
             Dim x As Integer
             Dim y As Integer
             ' GDI+ angles run clockwise from the X axis. The start angles 90, -180, -90 and 0
             ' select the bottom-left, top-left, top-right and bottom-right quarters.
             Select Case _type
                 Case CornerType.LeftBottom
-                    arc = 90
-                    p1 = New Point(0, _height)
-                    p3 = New Point(0, _height - ar + 1)
-                    p4 = New Point(_radius / 2, _height + 1)
+                    startAngle = 90
+                    corner = New Point(0, _height)
+                    firstEdgePoint = New Point(0, _height - arcRadius + 1)
+                    secondEdgePoint = New Point(_radius / 2, _height + 1)
 
                     x = 0
                     y = _height - _radius - 1
                 Case CornerType.LeftTop
-                    arc = -180
-                    p1 = New Point(0, 0)
-                    p3 = New Point(0, _radius / 2)
-                    p4 = New Point(_radius / 2, 0)
+                    startAngle = -180
+                    corner = New Point(0, 0)
+                    firstEdgePoint = New Point(0, _radius / 2)
+                    secondEdgePoint = New Point(_radius / 2, 0)
 
                     x = 0
                     y = 0
 
                 Case CornerType.RightTop
-                    arc = -90
-                    p1 = New Point(_width, 0)
-                    p3 = New Point(_width - ar, 0)
-                    p4 = New Point(_width, ar)
+                    startAngle = -90
+                    corner = New Point(_width, 0)
+                    firstEdgePoint = New Point(_width - arcRadius, 0)
+                    secondEdgePoint = New Point(_width, arcRadius)
 
                     ' The -1 makes the box end on the last column. For example, with width 100 and
                     ' radius 10 the box spans 89 to 99.
@@ -71,19 +71,19 @@ Public Class RoundedCornerOperation : Inherits ImageOperationBase
                     y = 0
 
                 Case CornerType.RightBottom
-                    arc = 0
-                    p1 = New Point(_width, _height)
-                    p3 = New Point(_width - ar - 1, _height - 1)
-                    p4 = New Point(_width - 1, _height - ar - 1)
+                    startAngle = 0
+                    corner = New Point(_width, _height)
+                    firstEdgePoint = New Point(_width - arcRadius - 1, _height - 1)
+                    secondEdgePoint = New Point(_width - 1, _height - arcRadius - 1)
                     x = _width - _radius - 1
                     y = _height - _radius - 1
             End Select
             Dim path As New GraphicsPath()
             ' Path from the corner along one edge, around the arc, then back to the corner. Only
             ' the area inside this path is filled.
-            path.AddLine(p1, p3)
-            path.AddArc(x, y, _radius, _radius, arc, 90)
-            path.AddLine(p4, p1)
+            path.AddLine(corner, firstEdgePoint)
+            path.AddArc(x, y, _radius, _radius, startAngle, 90)
+            path.AddLine(secondEdgePoint, corner)
             path.Flatten()
             g.SetClip(path)
             Using br As New SolidBrush(_backgroundcolor)
@@ -93,7 +93,7 @@ Public Class RoundedCornerOperation : Inherits ImageOperationBase
             path.Dispose()
 
             Using p As New Pen(_color)
-                g.DrawArc(p, x, y, _radius, _radius, arc, 90)
+                g.DrawArc(p, x, y, _radius, _radius, startAngle, 90)
             End Using
 
         End If
