@@ -21,6 +21,15 @@ Public Class ucIcon
     End Sub
 
     ''' <summary>
+    ''' Reports a leave only once the pointer is off the icon: under Mono a change of BorderStyle
+    ''' re-creates the window and raises MouseLeave while the pointer is still on it.
+    ''' </summary>
+    Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+        If Parent IsNot Nothing AndAlso Bounds.Contains(Parent.PointToClient(MousePosition)) Then Exit Sub
+        MyBase.OnMouseLeave(e)
+    End Sub
+
+    ''' <summary>
     ''' Loads the file again, after it was written anew.
     ''' </summary>
     Public Sub RefreshPicture()

@@ -3,7 +3,7 @@ Imports System.Threading
 
 ''' <summary>
 ''' The portal address check of dialUrl and the live preview, against the portal stand-in's page
-''' served on this machine.
+''' served on this machine, and the image panel's icons under the pointer.
 ''' </summary>
 Public Class FrontEndTests
     Inherits ThemeTestBase
@@ -76,6 +76,33 @@ Public Class FrontEndTests
         browser.Renavigate()
         WaitFor(Function() loads = 2)
         browser.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub IconUnderThePointerKeepsItsBorderUntilThePointerLeaves()
+        Dim panel As New ucImages
+        Dim form As New Form With {.ClientSize = panel.Size}
+        form.Controls.Add(panel)
+        form.Show()
+        panel.UpdateImages(New List(Of String) From {ImageFolder + "header_bkg.gif", ImageFolder + "top_menu_bkg.gif"})
+        Dim icon As ucIcon = panel.flpImages.Controls(0)
+        Dim leaves = 0
+        AddHandler icon.MouseLeave, Sub(s, e) leaves += 1
+
+        Cursor.Position = icon.PointToScreen(New Point(20, 20))
+        WaitFor(Function() icon.BorderStyle = BorderStyle.FixedSingle)
+        ' Under Mono the new border re-creates the icon's window while the pointer rests on it.
+        For i = 1 To 25
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Next
+        Assert.Equal(0, leaves)
+        Assert.Equal(BorderStyle.FixedSingle, icon.BorderStyle)
+
+        Cursor.Position = form.PointToScreen(New Point(form.ClientSize.Width - 5, form.ClientSize.Height - 5))
+        WaitFor(Function() leaves = 1)
+        Assert.Equal(BorderStyle.None, icon.BorderStyle)
+        form.Dispose()
     End Sub
 
     Private Shared Sub WaitFor(ByVal Condition As Func(Of Boolean))
